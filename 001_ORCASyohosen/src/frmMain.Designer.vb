@@ -236,7 +236,7 @@ Partial Class frmMain
         '
         'BarCode1
         '
-        Me.BarCode1._Type = WelvaLia.Types.QR
+        Me.BarCode1._Type = WelvaLia.Types.QRCode
         Me.BarCode1._Unit = WelvaLia.Units.Millimeter
         Me.BarCode1.BackColor = System.Drawing.Color.White
         Me.BarCode1.BarColor = System.Drawing.Color.Black
@@ -248,8 +248,8 @@ Partial Class frmMain
         Me.BarCode1.BlackRatio = 100
         Me.BarCode1.CharGap = 0!
         Me.BarCode1.CheckCharMode = True
-        Me.BarCode1.CheckPattern = WelvaLia.CheckPatterns.None
-        Me.BarCode1.CodeSet = WelvaLia.CodeSets.ValueString
+        Me.BarCode1.CheckPattern = WelvaLia.CheckPatterns.Md16
+        Me.BarCode1.CodeSet = WelvaLia.CodeSets.CodeSetAuto
         Me.BarCode1.DpiX = 72.0!
         Me.BarCode1.DpiY = 72.0!
         Me.BarCode1.DrawMessage = True
@@ -264,25 +264,25 @@ Partial Class frmMain
         Me.BarCode1.PDFColumn = 0
         Me.BarCode1.PDFInitialSymbol = False
         Me.BarCode1.PDFLevel = 0
-        Me.BarCode1.PDFModel = WelvaLia.PDFModels.Original
+        Me.BarCode1.PDFModel = WelvaLia.PDFModels.PDFDefault
         Me.BarCode1.PDFRatio = 7.5!
         Me.BarCode1.PDFRow = 0
         Me.BarCode1.Point = 8.1!
-        Me.BarCode1.QRConnect = WelvaLia.QRConnects.None
+        Me.BarCode1.QRConnect = WelvaLia.QRConnects.NotConn
         Me.BarCode1.QREscCode = CType(0, Byte)
-        Me.BarCode1.QRLevel = WelvaLia.QRLevels.Level1
-        Me.BarCode1.QRMask = WelvaLia.QRMasks.Mask_0
-        Me.BarCode1.QRModel = WelvaLia.QRModels.A
+        Me.BarCode1.QRLevel = WelvaLia.QRLevels.QRLevelM
+        Me.BarCode1.QRMask = WelvaLia.QRMasks.AutoMask
+        Me.BarCode1.QRModel = WelvaLia.QRModels.QRModel2
         Me.BarCode1.QRSymbolNumber = 0
-        Me.BarCode1.QRType = WelvaLia.QRTypes.Auto
+        Me.BarCode1.QRType = WelvaLia.QRTypes.QRAuto
         Me.BarCode1.Quiet = 0!
-        Me.BarCode1.Rotate = WelvaLia.Rotates.None
+        Me.BarCode1.Rotate = WelvaLia.Rotates.Rotate0
         Me.BarCode1.Size = New System.Drawing.Size(77, 77)
         Me.BarCode1.StartChar = Global.Microsoft.VisualBasic.ChrW(97)
         Me.BarCode1.StopChar = Global.Microsoft.VisualBasic.ChrW(97)
         Me.BarCode1.TabIndex = 2
         Me.BarCode1.TextRenderingHint = System.Drawing.Text.TextRenderingHint.SystemDefault
-        Me.BarCode1.Type = WelvaLia.Types.QR
+        Me.BarCode1.Type = WelvaLia.Types.QRCode
         Me.BarCode1.Unit = WelvaLia.Units.Millimeter
         Me.BarCode1.Value = "1234567890123"
         Me.BarCode1.ValueB = Nothing

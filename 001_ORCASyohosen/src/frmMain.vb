@@ -342,23 +342,23 @@ Public Class frmMain
         strPath = Get_AppPath2() & "\qr.wmf"
 
         With BarCode1
-            .QRModel = WelvaLia.QRModels.A
-            .Type = WelvaLia.Types.QR
-            .QRType = WelvaLia.QRTypes.Auto
+            .QRModel = WelvaLia.QRModels.QRModel2
+            .Type = WelvaLia.Types.QRCode
+            .QRType = WelvaLia.QRTypes.QRAuto
             .Unit = WelvaLia.Units.Millimeter
             .DpiX = 50
             .DpiY = 50
             .Element = 1.4
-            .QRLevel = WelvaLia.QRLevels.Level0
+            .QRLevel = WelvaLia.QRLevels.QRLevelL
             ' Structured connection lets long data span several linked symbols; the error branch
             ' below names 16 symbols as the limit.
-            .QRConnect = WelvaLia.QRConnects.Structured
+            .QRConnect = WelvaLia.QRConnects.AutoConn
             .QRSymbolNumber = 0
             .Value = strWData
             .Zoom = 65
 
             Select Case .ErrorNumber
-                Case WelvaLia.ErrorNumbers.QRConnect
+                Case WelvaLia.ErrorNumbers.errQRTooManySymbol
                     strMSG = "連結シンボル数が16を超えました。"
                 Case Else
 
