@@ -133,7 +133,7 @@ namespace WelvaLia
 			// Passed unchanged to the generator. The setter accepts QRLevelL through QRLevelH.
 			m_nQRLevel		=  QRLevels.QRLevelM;	// 誤り訂正レベル
 			// AutoMask leaves the mask choice to the generator. The setter accepts AutoMask
-			// through Pattern7.
+			// through QRMask111.
 			m_nQRMask		=  QRMasks.AutoMask;	// マスクパターン
 			// NotConn is the only connect mode allowed while QRType is QRAuto. The QRType and
 			// QRConnect setters each enforce half of that rule.
@@ -1636,8 +1636,8 @@ namespace WelvaLia
 
 				// Clears any earlier error before checking the new mask.
 				m_nErrorNumber	= ErrorNumbers.errNoError;
-				// Accepts AutoMask through Pattern7 in enum order.
-				if(value < QRMasks.AutoMask || value > QRMasks.Pattern7 )
+				// Accepts AutoMask through QRMask111 in enum order.
+				if(value < QRMasks.AutoMask || value > QRMasks.QRMask111 )
 				{
 					// Rejected masks leave the old one in place.
 					m_nErrorNumber	= ErrorNumbers.errQRMask;
