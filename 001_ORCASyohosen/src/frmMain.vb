@@ -801,7 +801,7 @@ Public Class frmMain
 
             End If
 
-            GroupBox2.Text = "検索結果  " & intCount.ToString & "件"
+            GroupBox3.Text = "保険情報  " & intCount.ToString & "件"
 
             intRet = 0
 
