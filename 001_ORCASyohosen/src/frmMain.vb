@@ -492,8 +492,9 @@ Public Class frmMain
                         strGengou = "平成"
                     End If
 
-                    ' The era name is removed because the shape above already marks it.
-                    .Cell("E13").Value = Convert.ToDateTime(strNowKanjyaBirth).ToString(strGenBirth).Replace(strGengou, "")
+                    ' The era name is removed because the shape above already marks it. 令和 has no
+                    ' box: strGengou stays Nothing and Replace keeps the era name in the text.
+                    .Cell("E13").Value = Replace(Convert.ToDateTime(strNowKanjyaBirth).ToString(strGenBirth), strGengou, "")
                 End If
 
                 ' 本人 and 家族 are the strings Set_Data2 produces from honkzkkbn.
