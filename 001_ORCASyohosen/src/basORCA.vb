@@ -31,11 +31,6 @@ Module basORCA
     Public strORCAHospitalCode As String = ""
     Public strORCAHospitalZip As String = ""
 
-    ' 元号の記号と開始日（Convert.ToDateTime が "S45/01/05" の形で読み戻せる記号）
-    Private ReadOnly strGengouKigou() As String = {"M", "T", "S", "H", "R"}
-    Private ReadOnly dtmGengouStart() As DateTime = {New DateTime(1868, 9, 8), New DateTime(1912, 7, 30), _
-        New DateTime(1926, 12, 25), New DateTime(1989, 1, 8), New DateTime(2019, 5, 1)}
-
     Public Function Create_OrcaKanjyaCode(ByVal strWCode As String) As String
         Return strWCode.Trim
     End Function
@@ -46,7 +41,7 @@ Module basORCA
     ''' </summary>
     Public Function Convert_ORCADate_Wareki2(ByVal objWDate As Object) As String
         Dim dtmWDate As DateTime
-        Dim ii As Integer
+        Dim calJP As New Globalization.JapaneseCalendar
 
         If objWDate Is Nothing OrElse IsDBNull(objWDate) Then
             Return ""
@@ -57,15 +52,14 @@ Module basORCA
             Return ""
         End If
 
-        For ii = dtmGengouStart.Length - 1 To 0 Step -1
-            If dtmWDate >= dtmGengouStart(ii) Then
-                Return strGengouKigou(ii) & (dtmWDate.Year - dtmGengouStart(ii).Year + 1).ToString("00") & "/" & _
-                    dtmWDate.Month.ToString("00") & "/" & dtmWDate.Day.ToString("00")
-            End If
-        Next
-
-        ' 明治より前は西暦のまま
-        Return dtmWDate.Year.ToString("0000") & "/" & dtmWDate.Month.ToString("00") & "/" & dtmWDate.Day.ToString("00")
+        Try
+            ' 元号の記号(Convert.ToDateTime が "S45/01/05" の形で読み戻せる)
+            Return "MTSHR".Substring(calJP.GetEra(dtmWDate) - 1, 1) & calJP.GetYear(dtmWDate).ToString("00") & "/" & _
+                dtmWDate.Month.ToString("00") & "/" & dtmWDate.Day.ToString("00")
+        Catch ex As ArgumentOutOfRangeException
+            ' 明治より前は西暦のまま
+            Return dtmWDate.ToString("yyyy/MM/dd", Globalization.CultureInfo.InvariantCulture)
+        End Try
     End Function
 
     Public Function Get_Sys_ORCA2() As Integer
