@@ -139,12 +139,7 @@ Namespace XlsReportCtrl
             intCol = col
         End Sub
 
-        Public Property Value As Object
-            Get
-                Dim rw As IRow = ctl.shtPage.GetRow(intRow)
-                If rw Is Nothing OrElse rw.GetCell(intCol) Is Nothing Then Return Nothing
-                Return rw.GetCell(intCol).ToString()
-            End Get
+        Public WriteOnly Property Value As Object
             Set(ByVal v As Object)
                 Dim rw As IRow = If(ctl.shtPage.GetRow(intRow), ctl.shtPage.CreateRow(intRow))
                 Dim ce As ICell = If(rw.GetCell(intCol), rw.CreateCell(intCol))
