@@ -605,6 +605,7 @@ Public Class frmMain
                 End If
                 .Visible = True
             End With
+            GroupBox3.Text = "保険情報"
 
             With dgvData
                 .Visible = False

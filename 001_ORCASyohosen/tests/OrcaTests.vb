@@ -67,6 +67,7 @@ Public Class OrcaTests
                    main.cmdSearch.PerformClick()
                    Assert.Equal(0, main.dgvData.Rows.Count)
                    Assert.Equal("検索結果  0件", main.GroupBox2.Text)
+                   Assert.Equal("保険情報", main.GroupBox3.Text)
                End Sub)
         Finally
             CloseMain(main)

@@ -72,8 +72,8 @@ namespace SelnoviaBarCode
 				{
 				case JAN13: Upc(v, 13, 11, new EAN13Writer(), 0, 3, 45, 5, 92, 3); break;
 				case JAN8: Upc(v, 8, 7, new EAN8Writer(), 0, 3, 31, 5, 64, 3); break;
-				case UPCA: Upc(v, 12, 7, new EAN13Writer(), 0, 10, 45, 5, 85, 10); break;
-				case UPCE: Upc(v, 8, 7, new UPCEWriter(), 0, 3, 45, 6); break;
+				case UPCA: Upc(v, 12, 9, new EAN13Writer(), 0, 10, 45, 5, 85, 10); break;
+				case UPCE: Upc(v, 8, 9, new UPCEWriter(), 0, 3, 45, 6); break;
 				case ITF6: case ITF14: case ITF16: case ITF: Itf(v); break;
 				case CodaBar: Codabar(v); break;
 				case Code39:
@@ -114,8 +114,8 @@ namespace SelnoviaBarCode
 			return true;
 		}
 
-		// JAN/UPC: one byte a module, quiet modules around, 2 for the guard bars (and UPC-A's end
-		// digits), given as start and length pairs.
+		// JAN/UPC: one byte a module, quiet modules around (GS1: 7 on the right, 9 for UPC-A), 2 for
+		// the guard bars (and UPC-A's end digits), given as start and length pairs.
 		void Upc(string v, int len, int quiet, UPCEANWriter w, params int[] guards)
 		{
 			string check = null;
@@ -127,7 +127,7 @@ namespace SelnoviaBarCode
 			if (!FixedDigits(ref v, len, check)) return;
 			NativeValue = v;
 			bool[] bits = w.encode(Type == UPCA ? "0" + v : v);
-			m_Pattern = new byte[bits.Length + quiet + 7];
+			m_Pattern = new byte[bits.Length + quiet + (Type == UPCA ? 9 : 7)];
 			for (int i = 0; i < bits.Length; i++) m_Pattern[quiet + i] = (byte)(bits[i] ? 1 : 0);
 			for (int g = 0; g < guards.Length; g += 2)
 				for (int i = guards[g]; i < guards[g] + guards[g + 1]; i++)
