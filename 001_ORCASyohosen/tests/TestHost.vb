@@ -90,7 +90,7 @@ Public Module TestHost
         Ui(Sub()
                f.Close()
                f.Dispose()
-               If NpgsqlDataRdr IsNot Nothing Then NpgsqlDataRdr.Close()
+               Close_NpgsqlDataRdr()
                NpgsqlConn.Close()
            End Sub)
     End Sub
