@@ -30,6 +30,7 @@ Module basAutoUpdate
                 Auto_Update = 0
             End If
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Auto_Update = 1
         End Try
 
@@ -47,21 +48,22 @@ Module basAutoUpdate
         Check_Update = False
 
         Try
-            Dim wbc As New System.Net.WebClient()
-            ' 文字コード(shift_jis)を設定する
-            wbc.Encoding = System.Text.Encoding.GetEncoding(932)
+            Dim body As String
+            Using wbc As New System.Net.WebClient()
+                ' 文字コード(shift_jis)を設定する
+                wbc.Encoding = System.Text.Encoding.GetEncoding(932)
 
-            Dim body As String = wbc.DownloadString(strUpdateURL)
-            wbc.Dispose()
+                body = wbc.DownloadString(strUpdateURL)
+            End Using
             '**Verが入ったら、比較して
             '**更新するかしないかリターン 　Return   True or False
             intFirst = body.IndexOf("Ver-", 0)
-            If intFirst <> 0 Then
+            If intFirst >= 0 Then
                 intLast = body.IndexOf(" は", intFirst)
                 strHtmlFile = body.Substring(intFirst, intLast - intFirst)
             End If
 
-            If strHtmlFile <> strAppVer Then
+            If strHtmlFile.Length > 0 AndAlso strHtmlFile <> strAppVer Then
                 Check_Update = True                         '更新あり
                 strUpdate_Version = strHtmlFile
             Else
@@ -69,7 +71,8 @@ Module basAutoUpdate
             End If
 
         Catch ex As Exception
-            Check_Update = False                        '更新なし
+            ' 読めない・解析できないページは更新なしとせず、Auto_Update がエラーを表示する
+            Throw
         End Try
     End Function
 

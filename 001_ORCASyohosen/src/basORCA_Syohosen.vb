@@ -109,9 +109,7 @@ Module basORCA_Syohosen
             wData1 = "1,1," & strHospCode.Trim & "," & strHospKen.Trim & "," & strHospName.Trim
             wIXData = wIXData & wData1 & vbCrLf
 
-            ' This also clears the shared postal code, so record 2 always has an empty postal code
-            ' field.
-            strORCAHospitalZip = ""
+            ' The postal code is the one ORCA参照 in frmOption last read (empty until then).
             wData1 = "2," & strORCAHospitalZip & "," & strHospAddress.Trim
             wIXData = wIXData & wData1 & vbCrLf
 

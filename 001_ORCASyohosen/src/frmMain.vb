@@ -71,15 +71,18 @@ Public Class frmMain
             With dgvData2
                 intSelRow = .CurrentCellAddress.Y
                 ' These cell indices follow Set_Grid2. Cell 0, the combination number, is not used
-                ' for printing.
-                strNowKanjyaHokenNumber = .Rows(intSelRow).Cells(1).Value.ToString.Trim
-                strNowKanjyaHokenKigo = .Rows(intSelRow).Cells(2).Value.ToString.Trim
-                strNowKanjyaHokenBango = .Rows(intSelRow).Cells(3).Value.ToString.Trim
-                strNowKanjyaHonka = .Rows(intSelRow).Cells(4).Value.ToString.Trim
-                strNowKanjyaKouhi1NumberF = .Rows(intSelRow).Cells(5).Value.ToString.Trim
-                strNowKanjyaKouhi1NumberJ = .Rows(intSelRow).Cells(6).Value.ToString.Trim
-                strNowKanjyaKouhi2NumberF = .Rows(intSelRow).Cells(7).Value.ToString.Trim
-                strNowKanjyaKouhi2NumberJ = .Rows(intSelRow).Cells(8).Value.ToString.Trim
+                ' for printing. A patient with no combination listed keeps the empty insurance
+                ' fields of Clear_Data.
+                If intSelRow >= 0 Then
+                    strNowKanjyaHokenNumber = .Rows(intSelRow).Cells(1).Value.ToString.Trim
+                    strNowKanjyaHokenKigo = .Rows(intSelRow).Cells(2).Value.ToString.Trim
+                    strNowKanjyaHokenBango = .Rows(intSelRow).Cells(3).Value.ToString.Trim
+                    strNowKanjyaHonka = .Rows(intSelRow).Cells(4).Value.ToString.Trim
+                    strNowKanjyaKouhi1NumberF = .Rows(intSelRow).Cells(5).Value.ToString.Trim
+                    strNowKanjyaKouhi1NumberJ = .Rows(intSelRow).Cells(6).Value.ToString.Trim
+                    strNowKanjyaKouhi2NumberF = .Rows(intSelRow).Cells(7).Value.ToString.Trim
+                    strNowKanjyaKouhi2NumberJ = .Rows(intSelRow).Cells(8).Value.ToString.Trim
+                End If
             End With
         End If
 
@@ -132,7 +135,11 @@ Public Class frmMain
 
         ' While this flag is 1, dgvData_SelectionChanged does nothing. Clearing and refilling the
         ' grid raises SelectionChanged, possibly before cell 7 of a new row is filled, so the
-        ' insurance grid is loaded once, after the fill, for the first row instead.
+        ' insurance grid is loaded once, after the fill, for the first row instead. A click on
+        ' 検索 while the rows are still loading (Set_Data lets it through DoEvents) is ignored.
+        If intWSearch = 1 Then
+            Exit Sub
+        End If
         intWSearch = 1
 
         strSQL = "SELECT tbl_ptnum.ptnum,tbl_ptinf.* FROM tbl_ptnum INNER JOIN tbl_ptinf ON tbl_ptnum.ptid=tbl_ptinf.ptid and tbl_ptnum.hospnum=tbl_ptinf.hospnum"
@@ -536,9 +543,10 @@ Public Class frmMain
                 End If
 
                 ' This reads the file Creat_QRCode just saved, so it must run after that call in
-                ' cmdPrint_Click.
-                Dim bmpQR As New Bitmap(strAddress)
-                .Cell("T42", 0, 0).Canvas.Draw(bmpQR)
+                ' cmdPrint_Click. The file is released at once, so the next print can save it again.
+                Using bmpQR As New Bitmap(strAddress)
+                    .Cell("T42", 0, 0).Canvas.Draw(bmpQR)
+                End Using
 
                 .Cell("A3").Value = "No." & strNowKanjyaCode
 
@@ -566,6 +574,7 @@ Public Class frmMain
 
         Catch ex As Exception
 
+            MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
         End Try
 

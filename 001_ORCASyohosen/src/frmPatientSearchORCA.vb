@@ -1,6 +1,8 @@
 Imports VB = Microsoft.VisualBasic
 Public Class frmPatientSearchORCA
     Private kanaButtons() As Button
+    ' 1 while Get_Data loads rows; a search clicked meanwhile (through DoEvents) is ignored.
+    Private intWSearch As Integer = 0
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         ' Closing without a choice leaves the code empty; only cmdOK fills it.
@@ -154,6 +156,11 @@ Public Class frmPatientSearchORCA
 
         intLoop = 0
 
+        If intWSearch = 1 Then
+            Exit Function
+        End If
+        intWSearch = 1
+
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         Try
@@ -217,7 +224,7 @@ Public Class frmPatientSearchORCA
             Cursor.Current = System.Windows.Forms.Cursors.Default
             MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Finally
-
+            intWSearch = 0
         End Try
     End Function
 

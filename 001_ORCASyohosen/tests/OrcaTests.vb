@@ -48,14 +48,18 @@ Public Class OrcaTests
         Patients()
         Dim main As frmMain = OpenMain()
         Try
+            SyncLock Captions : Captions.Clear() : End SyncLock
             Ui(Sub()
                    main.txtSCode.Text = " 00001 "
                    main.cmdSearch.PerformClick()
                    Assert.Equal("山田太郎", Col(main.dgvData, 1))
                    Assert.Equal("ﾔﾏﾀﾞ ﾀﾛｳ,女,S45/01/05,東京都千代田区1-1,03-1111-2222", String.Join(",", Enumerable.Range(2, 5).Select(Function(i) CStr(main.dgvData.Rows(0).Cells(i).Value))))
 
+                   ' A second 検索 while the rows load (it runs in Set_Data's DoEvents) is ignored.
                    main.txtSCode.Text = ""
+                   main.BeginInvoke(New Action(AddressOf main.cmdSearch.PerformClick))
                    main.cmdSearch.PerformClick()
+                   Assert.Empty(Captions)
                    Assert.Equal("00002,00003,00001", Col(main.dgvData, 0))
                    Assert.Equal("検索結果  3件", main.GroupBox2.Text)
                    ' The era dates read back as the birthdays (令和, 明治, 昭和).
@@ -121,6 +125,8 @@ Public Class OrcaTests
                                                f.txtSBirth.Text = "S45/1/5" : f.cmdSearch.PerformClick() : seen.Add(Col(f.dgvData, 1))
                                                f.txtSBirth.Text = "S45/13/45" : f.cmdSearch.PerformClick() : seen.Add(Col(f.dgvData, 1))
                                                f.txtSBirth.Text = "" : f.cmdSearch.PerformClick() : seen.Add(Col(f.dgvData, 0))
+                                               ' A kana button pressed while the rows load is ignored.
+                                               f.BeginInvoke(New Action(AddressOf f.cmdA.PerformClick)) : f.cmdSearch.PerformClick() : seen.Add(Col(f.dgvData, 0))
                                                f.dgvData.CurrentCell = f.dgvData.Rows(1).Cells(0)
                                                f.cmdOK.PerformClick()
                                            Finally
@@ -130,7 +136,7 @@ Public Class OrcaTests
                    tm.Start()
                    main.cmdName.PerformClick()
                End Sub)
-            Assert.Equal("山田太郎|加藤次郎|青木花子|山田太郎|山田太郎|00002,00003,00001", String.Join("|", seen))
+            Assert.Equal("山田太郎|加藤次郎|青木花子|山田太郎|山田太郎|00002,00003,00001|00002,00003,00001", String.Join("|", seen))
             Assert.Contains("生年月日エラー", Captions)
             Assert.Equal("00003", strNowORCAkanjyaCode)
             Assert.Equal("加藤次郎", strORCAPatientName)

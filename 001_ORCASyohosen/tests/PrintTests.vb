@@ -25,7 +25,7 @@ Public Class PrintTests
         Dim main As frmMain = OpenMain()
         Ui(Sub()
                strHospAddress = "東京都千代田区1-1" : strHospName = "テスト医院" : strHospTel = "03-0000-0000"
-               strHospKen = "13" : strHospTen = "1" : strHospCode = "1234567"
+               strHospKen = "13" : strHospTen = "1" : strHospCode = "1234567" : strORCAHospitalZip = "1000001"
                main.cmbDoctor.Text = "医師一郎-M123"
                If strCode.Length > 0 Then
                    main.txtSCode.Text = strCode
@@ -95,7 +95,7 @@ Public Class PrintTests
             ' 昭和 is marked on its box, so the birth date holds no era text.
             Assert.Equal("45年01月05日|" & Wareki(Today) & "|||", V(sh, "E13", "E15", "T16", "B38", "Z39"))
             Assert.Equal("M13,J12,E14,QR@T42", Marks(sh))
-            Assert.Equal(String.Join(vbCrLf, "JAHIS2", "1,1,1234567,13,テスト医院", "2,,東京都千代田区1-1", "3,03-0000-0000", "4,1,,", "5,,,医師一郎",
+            Assert.Equal(String.Join(vbCrLf, "JAHIS2", "1,1,1234567,13,テスト医院", "2,1000001,東京都千代田区1-1", "3,03-0000-0000", "4,1,,", "5,,,医師一郎",
                                      "11,00001,山田太郎,ﾔﾏﾀﾞ ﾀﾛｳ", "12,1", "13,19700105", "22,06130012", "23,記号,番号,1", "27,10131415,1234567", "51," & strToday, ""), Qr(sh))
             Assert.True(sh.HorizontallyCenter)
         Finally
@@ -138,6 +138,32 @@ Public Class PrintTests
             Assert.Equal("No.||||テスト医院|医師一郎", V(sh, "A3", "E11", "E13", "Y5", "S11", "S13"))
             Assert.Equal("QR@T42", Marks(sh))
             Assert.Contains(vbCrLf & "11,,," & vbCrLf, Qr(sh))
+        Finally
+            CloseMain(main)
+        End Try
+    End Sub
+
+    ' A patient with no insurance combination prints without insurer; a 公費 number too short for
+    ' its eight boxes stops the print with a message.
+    <Fact>
+    Public Sub Print_NoInsurance_ShortKouhiShowsError()
+        Dim main As frmMain = Open("")
+        Try
+            Db("DELETE FROM tbl_hkncombi WHERE ptid=2")
+            Db("UPDATE tbl_ptkohinf SET ftnjanum='1013' WHERE ptid=1")
+            Ui(Sub()
+                   main.txtSCode.Text = "00002"
+                   main.cmdSearch.PerformClick()
+               End Sub)
+            Assert.Equal("青木花子||", V(Print(main, True), "E11", "AA5", "F5"))
+            Ui(Sub()
+                   main.txtSCode.Text = "00001"
+                   main.cmdSearch.PerformClick()
+                   File.Delete(strOut)
+                   main.cmdPrint.PerformClick()
+               End Sub)
+            Assert.Equal({"エラー発生"}, Captions)
+            Assert.False(File.Exists(strOut))
         Finally
             CloseMain(main)
         End Try
