@@ -2427,13 +2427,15 @@ namespace WelvaLia
 			
 			// バーコードを描画
 			Draw(g, false);
+			g.Dispose();
 
 			// Dpi値変更
 			if(setDpi && m_nUnit == Units.Pixel)
 				bmVal.SetResolution(fxDpi, fyDpi);
 
-			// Returns a clone of the drawn bitmap.
-			return (Bitmap)bmVal.Clone();
+			// Returns a clone of the drawn bitmap and releases the original.
+			using(bmVal)
+				return (Bitmap)bmVal.Clone();
 		}
 
         /// <summary>
@@ -2481,8 +2483,9 @@ namespace WelvaLia
 			// Disposing the Graphics finishes the recording before the clone is taken.
 			g.Dispose();
 
-			// Returns a clone of the recorded metafile.
-			return (Metafile)mtf.Clone();
+			// Returns a clone of the recorded metafile and releases the original.
+			using(mtf)
+				return (Metafile)mtf.Clone();
 		}
 
         /// <summary>
@@ -2520,17 +2523,26 @@ namespace WelvaLia
 
 				// Records directly into the named file, with the same frame and format as
 				// GetMetafile.
-				Metafile	mtf = new Metafile(strFileName, hdc, rect ,MetafileFrameUnit.Pixel, m_nEmfType);
-				// The DC is no longer needed once the Metafile exists.
-				ReleaseDC(IntPtr.Zero, hdc);
+				Metafile	mtf;
+				try
+				{
+					mtf = new Metafile(strFileName, hdc, rect ,MetafileFrameUnit.Pixel, m_nEmfType);
+				}
+				finally
+				{
+					// The DC is no longer needed once the Metafile exists, or failed to.
+					ReleaseDC(IntPtr.Zero, hdc);
+				}
 
-				Graphics	g = Graphics.FromImage(mtf);
-				g.Clear(m_clrBackColor);
-				// Draws the barcode into the file-backed metafile.
-				Draw(g, false );
-				g.Dispose();
-				// Disposing the metafile closes it, so the file holds the complete recording.
-				mtf.Dispose();
+				// Disposing the metafile closes it, so the file holds the complete recording. Both
+				// are disposed also when drawing throws.
+				using(mtf)
+				using(Graphics	g = Graphics.FromImage(mtf))
+				{
+					g.Clear(m_clrBackColor);
+					// Draws the barcode into the file-backed metafile.
+					Draw(g, false );
+				}
 			}
 			catch
 			{
@@ -2576,17 +2588,26 @@ namespace WelvaLia
 					m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, m_BarCodeSize.Height, fyDpi));
 
 				// Records into the caller's stream, which stays open after this method returns.
-				Metafile	mtf = new Metafile(stream, hdc, rect ,MetafileFrameUnit.Pixel, m_nEmfType);
-				// The DC is no longer needed once the Metafile exists.
-				ReleaseDC(IntPtr.Zero, hdc);
+				Metafile	mtf;
+				try
+				{
+					mtf = new Metafile(stream, hdc, rect ,MetafileFrameUnit.Pixel, m_nEmfType);
+				}
+				finally
+				{
+					// The DC is no longer needed once the Metafile exists, or failed to.
+					ReleaseDC(IntPtr.Zero, hdc);
+				}
 
-				Graphics	g = Graphics.FromImage(mtf);
-				g.Clear(m_clrBackColor);
-				// Draws the barcode into the stream-backed metafile.
-				Draw(g, false );
-				g.Dispose();
-				// Disposing the metafile finishes writing the recording to the stream.
-				mtf.Dispose();
+				// Disposing the metafile finishes writing the recording to the stream. Both are
+				// disposed also when drawing throws.
+				using(mtf)
+				using(Graphics	g = Graphics.FromImage(mtf))
+				{
+					g.Clear(m_clrBackColor);
+					// Draws the barcode into the stream-backed metafile.
+					Draw(g, false );
+				}
 			}
 			catch
 			{
@@ -2655,12 +2676,17 @@ namespace WelvaLia
 			pd.DocumentName = DocumentName;
 			// Runs synchronously, so the offsets are still set while the page handler runs.
 			// Printing exceptions propagate to the caller.
-			pd.Print();
-
-			// Cleared so that the offset does not leak into later screen, bitmap or metafile
-			// drawing.
-			m_fxPrintPos	= 0;
-			m_fyPrintPos	= 0;
+			try
+			{
+				pd.Print();
+			}
+			finally
+			{
+				// Cleared, also when printing throws, so that the offset does not leak into later
+				// screen, bitmap or metafile drawing.
+				m_fxPrintPos	= 0;
+				m_fyPrintPos	= 0;
+			}
 
 			// Always true once Print returns. Failures surface as exceptions instead.
 			return true;
@@ -2989,6 +3015,9 @@ namespace WelvaLia
 			float	nMoveX		= 0;
             float	nMoveY		= 0;
 			string	Message		= null;		// 文字列表示用
+			// JAN and UPC text takes digits from fixed positions. Padding to 13 with spaces lets a
+			// shorter NativeValue print what it has.
+			string	strNativeValue	= m_strNativeValue.PadRight(13);
 			float	nPosX		= 0;
 			float	nPosY		= 0;
 			Units	nUnit		= Units.Pixel;
@@ -3099,9 +3128,8 @@ namespace WelvaLia
 					// by FillRectangle's transform like everything else.
 					nMoveX = (fOneSlit * 11 - nPosX) / 2.0F;
 					nMoveY = fBarHeight + m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 0.3F * m_nZoom / 100.0F, fyDpi);
-					// NativeValue must have at least 13 characters here. Substring throws
-					// ArgumentOutOfRangeException otherwise.
-					Message =  m_strNativeValue.Substring(0,1);
+					// Missing characters of a NativeValue shorter than 13 print as spaces.
+					Message =  strNativeValue.Substring(0,1);
 					DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 
 					// The first group starts at module 14 and each digit occupies a 7-module slot.
@@ -3113,7 +3141,7 @@ namespace WelvaLia
 					i = 1;
 					for(; i < 7; i++)
 					{
-						Message =  m_strNativeValue.Substring(i,1);
+						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 						nMoveX += fOneSlit * 7;
 					}
@@ -3125,15 +3153,15 @@ namespace WelvaLia
 					i = 7;
 					for(; i < 13; i++)
 					{
-						Message =  m_strNativeValue.Substring(i,1);
+						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 						nMoveX += fOneSlit * 7;
 					}
 				}
 
 	            break;
-			// Same geometry as JAN13. The text is two groups of four, starting at module 10, and
-			// NativeValue needs at least 8 characters.
+			// Same geometry as JAN13. The text is two groups of four, starting at module 10, from
+			// the first 8 characters.
 			case Types.JAN8:
 				fMessageWidthTmp = m_ConvertUnit.ConvertFromFontSize(m_Font);
 				fMessageWidth    = m_Font.Size  * fMessageWidthTmp;						// メッセージの幅
@@ -3153,7 +3181,7 @@ namespace WelvaLia
 					fBarHeight = m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 22.86F * m_nZoom / 100, fyDpi);
 				fLength = fBarHeight;
 				if(!m_bFlatHeight )
-					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, m_fyDpi);
+					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, fyDpi);
 
 				fBarSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_nPatternSize * fOneSlit, fxDpi);
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
@@ -3200,7 +3228,7 @@ namespace WelvaLia
 					i = 0;
 					for(; i < 4; i++)
 					{
-						Message =  m_strNativeValue.Substring(i,1);
+						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 						nMoveX += fOneSlit * 7;
 					}
@@ -3211,15 +3239,15 @@ namespace WelvaLia
 					i = 4;
 					for(; i < 8; i++)
 					{
-						Message =  m_strNativeValue.Substring(i,1);
+						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 						nMoveX += fOneSlit * 7;
 					}
 				}
 
 	            break;
-			// Same bar geometry. The text is a digit outside each end plus two groups of five, and
-			// NativeValue needs at least 12 characters.
+			// Same bar geometry. The text is a digit outside each end plus two groups of five, from
+			// the first 12 characters.
 			case Types.UPCA:
 				fMessageWidthTmp = m_ConvertUnit.ConvertFromFontSize(m_Font);
 				fMessageWidth    = m_Font.Size  * fMessageWidthTmp;						// メッセージの幅
@@ -3238,7 +3266,7 @@ namespace WelvaLia
 					fBarHeight = m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 22.86F * m_nZoom / 100, fyDpi);
 				fLength = fBarHeight;
 				if(!m_bFlatHeight )
-					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, m_fyDpi);
+					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, fyDpi);
 
 				fBarSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_nPatternSize * fOneSlit, fxDpi);
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
@@ -3279,7 +3307,7 @@ namespace WelvaLia
 					// The first digit is centred in 7 modules.
 					nMoveX = (fOneSlit * 7 - nPosX) / 2.0F;
 					nMoveY = fBarHeight + m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 0.3F * m_nZoom / 100.0F, fyDpi);
-					Message =  m_strNativeValue.Substring(0,1);
+					Message =  strNativeValue.Substring(0,1);
 					DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 
 					// The inner groups start at module 17.
@@ -3289,7 +3317,7 @@ namespace WelvaLia
 					i = 1;
 					for(; i < 6; i++)
 					{
-						Message =  m_strNativeValue.Substring(i,1);
+						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 						nMoveX += fOneSlit * 7;
 					}
@@ -3299,7 +3327,7 @@ namespace WelvaLia
 					i = 6;
 					for(; i < 11; i++)
 					{
-						Message =  m_strNativeValue.Substring(i,1);
+						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 						nMoveX += fOneSlit * 7;
 					}
@@ -3307,13 +3335,13 @@ namespace WelvaLia
 					// Moves past 10 modules to print the last digit at the right.
 					nMoveX += fOneSlit * 10;
 					// The twelfth character is printed alone at the right end.
-					Message =  m_strNativeValue.Substring(11,1);
+					Message =  strNativeValue.Substring(11,1);
 					DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 				}
 
 	            break;
-			// UPCE prints a digit outside each end and six in the middle. NativeValue needs at
-			// least 8 characters.
+			// UPCE prints a digit outside each end and six in the middle, from the first 8
+			// characters.
 			case Types.UPCE:
 				fMessageWidthTmp = m_ConvertUnit.ConvertFromFontSize(m_Font);
 				fMessageWidth    = m_Font.Size  * fMessageWidthTmp;						// メッセージの幅
@@ -3333,7 +3361,7 @@ namespace WelvaLia
 					fBarHeight = m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 22.86F * m_nZoom / 100, fyDpi);
 				fLength = fBarHeight;
 				if(!m_bFlatHeight )
-					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, m_fyDpi);
+					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, fyDpi);
 
 				fBarSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_nPatternSize * fOneSlit, fxDpi);
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
@@ -3373,7 +3401,7 @@ namespace WelvaLia
 					// The first digit is centred in 7 modules.
 					nMoveX = (fOneSlit * 7 - nPosX) / 2.0F;
 					nMoveY = fBarHeight + m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 0.3F * m_nZoom / 100.0F, fyDpi);
-					Message =  m_strNativeValue.Substring(0,1);
+					Message =  strNativeValue.Substring(0,1);
 					DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 
 					// The six middle digits start at module 10.
@@ -3383,14 +3411,14 @@ namespace WelvaLia
 					i = 1;
 					for(; i < 7; i++)
 					{
-						Message =  m_strNativeValue.Substring(i,1);
+						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 						nMoveX += fOneSlit * 7;
 					}
 
 					// Moves 6 modules past the last middle digit to print the final character.
 					nMoveX += fOneSlit * 6;
-					Message =  m_strNativeValue.Substring(7,1);
+					Message =  strNativeValue.Substring(7,1);
 					DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
 				}
 
@@ -3932,7 +3960,7 @@ namespace WelvaLia
 				// Width covers the matrix columns plus both margins.
 				fBarSize  = m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_PatternSize.Width  * fOneSlit + fQuiet * 2, fxDpi);
 				// Height is the rows times the row height.
-				fDtwSize  = m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_PatternSize.Height * fBarHeight, fxDpi);
+				fDtwSize  = m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_PatternSize.Height * fBarHeight, fyDpi);
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
 					fElement		= fBarSize;
@@ -3971,11 +3999,11 @@ namespace WelvaLia
 			// Shifts and widens the rectangle according to BlackRatio.
 			float	nMove;
 			float	nPar;
-			// Only millimetre drawing is adjusted. For example, with a ratio of 110 and ex − sx of
-			// 10, sx drops by 0.005 and ex grows by 0.005.
+			// Only millimetre drawing is adjusted. For example, with a ratio of 110 and a width ex
+			// of 10, sx drops by 0.005 and ex grows by 0.005.
 			if(nUnit == Units.Millimeter && m_nBlackRatio != 100 )
 			{
-				nMove = (ex - sx) * ( m_nBlackRatio - 100) / 10000;
+				nMove = ex * ( m_nBlackRatio - 100) / 10000;
 				nPar  = nMove / 2;
 				nMove = nPar - nMove;
 				sx	  = sx + (float)nMove;
@@ -4053,6 +4081,7 @@ namespace WelvaLia
 			// The text quality hint is set on the Graphics before each draw.
 			g.TextRenderingHint	= m_nTextRenderingHint;
 			g.DrawString(str, font, this.m_brBarColor, point);
+			font.Dispose();
 		}
 
 
@@ -4482,12 +4511,12 @@ namespace WelvaLia
 				if(m_ConvertUnit.ConvertUnits(Units.Millimeter, m_nUnit, fchrBar, fxDpi) + fBlackRevi + fWhiteRevi <= 0)
 					fBlackRevi = fWhiteRevi = 0;
 
-				// When they stay in force, the raw correction values are converted from the
-				// current unit to millimetres for the width sum.
+				// When they stay in force, the raw correction values are converted from pixels to
+				// millimetres for the width sum.
 				if(fBlackRevi != 0 || fWhiteRevi != 0)
 				{
-					fBlackRevi		= m_ConvertUnit.ConvertUnits(m_nUnit, Units.Millimeter, m_nBlackBarRevision, fxDpi);
-					fWhiteRevi		= m_ConvertUnit.ConvertUnits(m_nUnit, Units.Millimeter, m_nWhiteBarRevision, fxDpi);
+					fBlackRevi		= m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, m_nBlackBarRevision, fxDpi);
+					fWhiteRevi		= m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, m_nWhiteBarRevision, fxDpi);
 				}
 
 				// Bars and spaces are counted separately because they are widened separately.

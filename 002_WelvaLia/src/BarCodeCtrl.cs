@@ -1438,6 +1438,7 @@ namespace WelvaLia
 		/// <param name="e"></param>
 		protected override void OnSizeChanged(System.EventArgs e)
 		{
+			base.OnSizeChanged(e);
 			// Any outside resize, including the 200 by 100 set in InitializeComponent, is undone
 			// because PropertyChange sets the size back to the symbol's.
 			PropertyChange();
@@ -1455,6 +1456,7 @@ namespace WelvaLia
 			// Truncating to int here matches OnPaint, so both paths compute the same size from the
 			// same dpi and don't keep resizing each other.
 			SizeF size = m_BarCodeClass.GetBarCodeSize(Units.Pixel, g.DpiX, g.DpiY);
+			g.Dispose();
 			this.Size = new Size((int)size.Width, (int)size.Height);
 
 			// 再描画

@@ -114,6 +114,7 @@ namespace WelvaLia
 			float fEmHgt = fontFamily.GetEmHeight(ConvFont.Style);
 			// ベースラインから次の行のベースラインまでの距離
 			float fLineSp = fontFamily.GetLineSpacing(ConvFont.Style);
+			fontFamily.Dispose();
 
 			// 字面の高さに対する行間の比率を返す
 			return fLineSp / fEmHgt;

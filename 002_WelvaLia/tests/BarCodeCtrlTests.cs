@@ -91,6 +91,40 @@ public class BarCodeCtrlTests
 		Assert.Equal(expected, bars.ToString());
 	}
 
+	// Drawn in millimetres: the black ratio and the pixel bar correction barely change the symbol.
+	[Theory]
+	[InlineData(150, 0)]
+	[InlineData(100, 1)]
+	public void MillimetreCode128(int blackRatio, int blackRevision)
+	{
+		BarCodeCtrl bc = Make(Types.Code128, "Abc-123 Abc-123 Abc-123");
+		bc.Unit = Units.Millimeter;
+		int width = bc.GetBitmap().Width;
+		bc.BlackRatio = blackRatio;
+		bc.BlackBarRevisionValue = blackRevision;
+		Bitmap bmp = bc.GetBitmap();
+		Assert.InRange(bmp.Width, width, width * 3 / 2);
+		Assert.Equal("Abc-123 Abc-123 Abc-123", Read(bmp, BarcodeFormat.CODE_128));
+	}
+
+	[Fact]
+	public void ResizeRaisesSizeChanged()
+	{
+		BarCodeCtrl bc = Make(Types.Code128, "A");
+		int raised = 0;
+		bc.SizeChanged += (s, e) => raised++;
+		bc.Value = "ABCDEFGH";
+		Assert.True(raised > 0);
+	}
+
+	[Fact]
+	public void ShortJan13NativeValueDraws()
+	{
+		BarCodeCtrl bc = Make(Types.JAN13, "4901234567894");
+		bc.NativeValue = "4901";
+		Assert.NotNull(bc.GetBitmap());
+	}
+
 	static bool Dark(Bitmap bmp, int x, int y)
 	{
 		return bmp.GetPixel(x, y).GetBrightness() < 0.5f;
