@@ -37,7 +37,7 @@ Public Class frmMain
         Dim intSelRow As Integer
         Dim intRet As Integer
         Dim intMayaku As Integer = 0
-        Dim strkeijyoubi As String = ""
+        Dim strQRData As String = ""
         Dim sArray() As String
 
         ' Without 患者なし an empty result grid stops printing. With it, the form prints without
@@ -119,8 +119,8 @@ Public Class frmMain
 
         ' Order matters: the JAHIS text is encoded into qr.wmf first, and Print_Syohosen then
         ' reads that file from disk and places it on the form.
-        strkeijyoubi = Create_JAHIS2Data(intMayaku)
-        intRet = Creat_QRCode(strkeijyoubi)
+        strQRData = Create_JAHIS2Data(intMayaku)
+        intRet = Creat_QRCode(strQRData)
 
         intRet = Print_Syohosen()
 
@@ -387,7 +387,7 @@ Public Class frmMain
     Private Function Print_Syohosen() As Integer
         Dim intRet As Integer
         Dim strPrinter As String
-        Dim strAddress As String = ""
+        Dim strQRPath As String = ""
 
         Dim strGengou As String
         Dim dtmBirth As DateTime
@@ -397,7 +397,7 @@ Public Class frmMain
 
             strPrinter = cmbPrinter.Text
 
-            strAddress = Get_AppPath2() & "\qr.wmf"
+            strQRPath = Get_AppPath2() & "\qr.wmf"
 
             With XlsReportCtrl1
 
@@ -544,7 +544,7 @@ Public Class frmMain
 
                 ' This reads the file Creat_QRCode just saved, so it must run after that call in
                 ' cmdPrint_Click. The file is released at once, so the next print can save it again.
-                Using bmpQR As New Bitmap(strAddress)
+                Using bmpQR As New Bitmap(strQRPath)
                     .Cell("T42", 0, 0).Canvas.Draw(bmpQR)
                 End Using
 

@@ -147,7 +147,7 @@ Public Class frmPatientSearchORCA
     End Sub
 
     Private Function Get_Data(ByVal strWSQL As String) As Integer
-        Dim lngRet As Integer = -1
+        Dim intRet As Integer = -1
         Dim intRow As Integer = 0
         Dim intRec As Integer = 0
         Dim intLoop As Integer = 0
@@ -177,7 +177,7 @@ Public Class frmPatientSearchORCA
                 .Visible = True
             End With
 
-            lngRet = Execute_QueryNpgSQL(strWSQL, 1)
+            intRet = Execute_QueryNpgSQL(strWSQL, 1)
 
             ' Execute_QueryNpgSQL leaves its results in NpgsqlDataRdr; with no rows the grid
             ' simply stays empty.
@@ -216,7 +216,7 @@ Public Class frmPatientSearchORCA
             End If
 
 
-            lngRet = 0
+            intRet = 0
         Catch ex As Exception
             ' The grid may have been hidden when the error occurred, so it is shown again along
             ' with the normal cursor.

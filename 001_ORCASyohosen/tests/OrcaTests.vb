@@ -1,4 +1,4 @@
-''' <summary>The ORCA jobs against the stand-in database (stubs/orca) with rows inserted here.</summary>
+''' <summary>Patient searches, ORCA settings, doctors and clinic data against the stand-in database (stubs/orca) with rows inserted here.</summary>
 Public Class OrcaTests
 
     Private Shared Sub Patient(ByVal intPtid As Integer, ByVal strNum As String, ByVal strName As String, ByVal strKana As String, ByVal strBirth As String)

@@ -3,7 +3,7 @@ Imports NPOI.HSSF.UserModel
 Imports NPOI.SS.UserModel
 Imports NPOI.SS.Util
 
-''' <summary>印刷 (job 6) through frmMain: the workbook the report control writes and its QR picture.</summary>
+''' <summary>印刷 through frmMain: the workbook the report control writes and its QR picture.</summary>
 Public Class PrintTests
 
     Private Shared ReadOnly strOut As String = Path.Combine(Application.StartupPath, "白紙 院外処方箋.xls")
