@@ -6,7 +6,7 @@ dotnet build ORCASyohosen.sln -nologo -v q || { echo "0 passed, 1 failed"; exit 
 export LANG=ja_JP.UTF-8 MONO_IOMAP=all
 rm -f /tmp/orca-test-*.xml
 n=0
-for dll in 002_WelvaLia/tests/bin/Debug/net48/WelvaLia.Tests.dll 001_ORCASyohosen/tests/bin/Debug/net48/ORCASyohosen.Tests.dll; do
+for dll in WelvaLia/tests/bin/Debug/net48/WelvaLia.Tests.dll ORCASyohosen/tests/bin/Debug/net48/ORCASyohosen.Tests.dll; do
   n=$((n+1))
   xvfb-run -a mono "$(dirname "$dll")/xunit.console.exe" "$dll" -noshadow -xml "/tmp/orca-test-$n.xml"
 done
