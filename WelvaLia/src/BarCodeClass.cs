@@ -1175,9 +1175,9 @@ namespace WelvaLia
 				}
 				// エレメント幅が 0.508mm 未満のときは倍率を 2.2 以上にする
 				if(value < 2.2 && m_fElement < 0.508F )
-					m_fBarRatio		= (float)	(2.2	);
+					m_fBarRatio		= 2.2F;
 				else
-					m_fBarRatio		= (float)	(value	);
+					m_fBarRatio		= value;
 
 				// バーコードのサイズ計算
 				CalcBarCodeSize();
@@ -1369,7 +1369,7 @@ namespace WelvaLia
 				// Clears any earlier error before checking the new pattern.
 				m_nErrorNumber	= ErrorNumbers.errNoError;
 				// Accepts integer values 0 to 6.
-				if((int)value < 0 || (int)value > 6 )
+				if(value < CheckPatterns.Md16 || value > CheckPatterns.Rz )
 				{
 					// Rejected patterns leave the old one in place.
 					m_nErrorNumber	= ErrorNumbers.errCheckPattern;
@@ -1462,7 +1462,7 @@ namespace WelvaLia
 
 				// Model 1 is refused while the current QRType is above 14. Together with the
 				// QRType setter, this keeps model 1 paired only with types up to 14.
-				if(value == QRModels.QRModel1 && (int)m_nQRType > 14 )
+				if(value == QRModels.QRModel1 && m_nQRType > QRTypes.QRType14 )
 				{
 					// The model stays as it was.
 					m_nErrorNumber	= ErrorNumbers.errQRModel;
@@ -1503,7 +1503,7 @@ namespace WelvaLia
 				// Clears any earlier error before checking the new type.
 				m_nErrorNumber	= ErrorNumbers.errNoError;
 				// Accepts QRAuto up to integer value 40.
-				if(value < QRTypes.QRAuto || (int)value > 40 )
+				if(value < QRTypes.QRAuto || value > QRTypes.QRType40 )
 				{
 					// Rejected types leave the old one in place.
 					m_nErrorNumber	= ErrorNumbers.errQRType;
@@ -1515,7 +1515,7 @@ namespace WelvaLia
 
 				// Model 1 accepts only types up to 14, the same limit the QRModel setter checks
 				// from the other side.
-				if(m_nQRModel == QRModels.QRModel1 && (int)value > 14 )
+				if(m_nQRModel == QRModels.QRModel1 && value > QRTypes.QRType14 )
 				{
 					// The type stays as it was.
 					m_nErrorNumber	= ErrorNumbers.errQRType;
@@ -1566,17 +1566,13 @@ namespace WelvaLia
 				if(m_nQRType != QRTypes.QRAuto)
 					return m_nQRType;
 
-				// Holds the generator's choice as an int before the cast to QRTypes.
-				int nType = 0;
 				// Without a generator this returns m_nQRType, which is QRAuto here.
 				if(m_objBarCode == null)
 					return m_nQRType;
 				// Reads the generator's own QRAutoType, which reflects the data of the last
 				// CreatePattern call. Settings changed since then are not reflected.
 				PropertyInfo	p		= m_typeBarCode.GetProperty("QRAutoType");
-				nType = (int) p.GetValue( m_objBarCode, null );
-
-				return (QRTypes) nType;
+				return (QRTypes)(int) p.GetValue( m_objBarCode, null );
 			}
 		}
 
@@ -1677,7 +1673,7 @@ namespace WelvaLia
 				// Clears any earlier error before checking the new mode.
 				m_nErrorNumber	= ErrorNumbers.errNoError;
 				// Accepts NotConn up to integer value 2.
-				if(value < QRConnects.NotConn || (int)value > 2 )
+				if(value < QRConnects.NotConn || value > QRConnects.ManualConn )
 				{
 					// Rejected modes leave the old one in place.
 					m_nErrorNumber	= ErrorNumbers.errQRConnect;
@@ -1795,7 +1791,7 @@ namespace WelvaLia
 				// Clears any earlier error before checking the new model.
 				m_nErrorNumber	= ErrorNumbers.errNoError;
 				// Accepts PDFDefault up to integer value 1.
-				if(value < PDFModels.PDFDefault || (int)value > 1 )
+				if(value < PDFModels.PDFDefault || value > PDFModels.PDFEasy )
 				{
 					// Rejected models leave the old one in place.
 					m_nErrorNumber	= ErrorNumbers.errPDFModel;
@@ -2987,17 +2983,17 @@ namespace WelvaLia
 			int		nMessageCount	= 0;	// メッセージの文字数
 
 			float	fOneSlit	= 0;			// エレメント幅
-            float	fHalfSlit	= 0;			// 文字の間隔
+            float	fCharGap	= 0;			// 文字の間隔
 			float	fTmeasure	= 0;			// 1文字分の幅
 			float	fBarHeight	= 0;			// バーの高さ
             float	fLength		= 0;			// ガードバーの長さ
 			float	fQuiet		= 0;			// 左右空き
 			float	fGap		= 0;			// ベアラーの太さ（縦方向）
 			float	fOffset		= 0;			// ワイドバー等による位置のずれ
-			float	fWideBar	= 0;			// ベアラー内のバーコード幅
+			float	fInnerWidth	= 0;			// ベアラー内のバーコード幅
             float	fBarSize	= 0;			// バーコードの幅
 			float	fDtwSize	= 0;			// バーコードの高さ
-			float	fElement;					// 幅と高さの入れ替え用
+			float	fSwap;					// 幅と高さの入れ替え用
             float	fxDpi;
 			float	fyDpi;
 
@@ -3075,7 +3071,7 @@ namespace WelvaLia
 				fLength = fBarHeight;
 				// Unless FlatHeight is on, guard bars extend by zoom/100 mm.
 				if(!m_bFlatHeight )
-					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, fyDpi);
+					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_nZoom / 100.0F, fyDpi);
 
 				// Stored sizes are in millimetres whatever unit the drawing uses.
 				fBarSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_nPatternSize * fOneSlit, fxDpi);
@@ -3088,9 +3084,9 @@ namespace WelvaLia
 				// A quarter turn swaps width and height.
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 // Must be set before any FillRectangle call, because FillRectangle derives the
@@ -3106,12 +3102,12 @@ namespace WelvaLia
 				while(i < m_nPatternSize)
 				{
 					// A normal bar at module i, fBarHeight high.
-					if( m_Pattern[i] == 1 )
+					if( m_Pattern[i] == (int)ElementTypes.Bar )
 					{
 						FillRectangle(g, i * fOneSlit, j, fOneSlit, fBarHeight, nUnit, fxDpi, fyDpi);
 					}
 					// ガードバー（長いバー）
-					else if( m_Pattern[i] == 2 )
+					else if( m_Pattern[i] == (int)ElementTypes.LongBar )
 					{
 						FillRectangle(g, i * fOneSlit, j, fOneSlit, fLength, nUnit, fxDpi, fyDpi);
 					}
@@ -3138,8 +3134,7 @@ namespace WelvaLia
 					nMoveX = nMoveX + (fOneSlit * 7 - nPosX) / 2.0F;
 
 					// Characters 1 to 6 form the left group.
-					i = 1;
-					for(; i < 7; i++)
+					for(i = 1; i < 7; i++)
 					{
 						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
@@ -3150,8 +3145,7 @@ namespace WelvaLia
 					nMoveX += fOneSlit * 5;
 
 					// Characters 7 to 12 form the right group.
-					i = 7;
-					for(; i < 13; i++)
+					for(i = 7; i < 13; i++)
 					{
 						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
@@ -3181,7 +3175,7 @@ namespace WelvaLia
 					fBarHeight = m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 22.86F * m_nZoom / 100, fyDpi);
 				fLength = fBarHeight;
 				if(!m_bFlatHeight )
-					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, fyDpi);
+					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_nZoom / 100.0F, fyDpi);
 
 				fBarSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_nPatternSize * fOneSlit, fxDpi);
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
@@ -3190,9 +3184,9 @@ namespace WelvaLia
 					fDtwSize += 0.3F * m_nZoom / 100.0F;
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3202,12 +3196,12 @@ namespace WelvaLia
                 j = 0;
 				while(i < m_nPatternSize)
 				{
-					if( m_Pattern[i] == 1 )
+					if( m_Pattern[i] == (int)ElementTypes.Bar )
 					{
 						FillRectangle(g, i * fOneSlit, j, fOneSlit, fBarHeight, nUnit, fxDpi, fyDpi);
 					}
 					// ガードバー（長いバー）
-					else if( m_Pattern[i] == 2 )
+					else if( m_Pattern[i] == (int)ElementTypes.LongBar )
 					{
 						FillRectangle(g, i * fOneSlit, j, fOneSlit, fLength, nUnit, fxDpi, fyDpi);
 					}
@@ -3225,8 +3219,7 @@ namespace WelvaLia
 
 					// Each digit is centred in its 7-module slot.
 					nMoveX = nMoveX + (fOneSlit * 7 - nPosX) / 2;
-					i = 0;
-					for(; i < 4; i++)
+					for(i = 0; i < 4; i++)
 					{
 						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
@@ -3236,8 +3229,7 @@ namespace WelvaLia
 					// Skips the 5 centre modules before the second group.
 					nMoveX += fOneSlit * 5;
 
-					i = 4;
-					for(; i < 8; i++)
+					for(i = 4; i < 8; i++)
 					{
 						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
@@ -3266,7 +3258,7 @@ namespace WelvaLia
 					fBarHeight = m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 22.86F * m_nZoom / 100, fyDpi);
 				fLength = fBarHeight;
 				if(!m_bFlatHeight )
-					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, fyDpi);
+					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_nZoom / 100.0F, fyDpi);
 
 				fBarSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_nPatternSize * fOneSlit, fxDpi);
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
@@ -3275,9 +3267,9 @@ namespace WelvaLia
 					fDtwSize += 0.3F * m_nZoom / 100.0F;
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3287,12 +3279,12 @@ namespace WelvaLia
                 j = 0;
 				while(i < m_nPatternSize)
 				{
-					if( m_Pattern[i] == 1 )
+					if( m_Pattern[i] == (int)ElementTypes.Bar )
 					{
 						FillRectangle(g, i * fOneSlit, j, fOneSlit, fBarHeight, nUnit, fxDpi, fyDpi);
 					}
 					// ガードバー（長いバー）
-					else if( m_Pattern[i] == 2 )
+					else if( m_Pattern[i] == (int)ElementTypes.LongBar )
 					{
 						FillRectangle(g, i * fOneSlit, j, fOneSlit, fLength, nUnit, fxDpi, fyDpi);
 					}
@@ -3314,8 +3306,7 @@ namespace WelvaLia
 					nMoveX = fOneSlit * 17;
 					nMoveX = nMoveX + (fOneSlit * 7 - nPosX) / 2.0F;
 
-					i = 1;
-					for(; i < 6; i++)
+					for(i = 1; i < 6; i++)
 					{
 						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
@@ -3324,8 +3315,7 @@ namespace WelvaLia
                 
 					nMoveX += fOneSlit * 5;
 
-					i = 6;
-					for(; i < 11; i++)
+					for(i = 6; i < 11; i++)
 					{
 						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
@@ -3361,7 +3351,7 @@ namespace WelvaLia
 					fBarHeight = m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 22.86F * m_nZoom / 100, fyDpi);
 				fLength = fBarHeight;
 				if(!m_bFlatHeight )
-					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, (float)m_nZoom / 100.0F, fyDpi);
+					fLength += m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_nZoom / 100.0F, fyDpi);
 
 				fBarSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_nPatternSize * fOneSlit, fxDpi);
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
@@ -3370,9 +3360,9 @@ namespace WelvaLia
 					fDtwSize += 0.3F * m_nZoom / 100.0F;
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3382,12 +3372,12 @@ namespace WelvaLia
                 j = 0;
 				while(i < m_nPatternSize)
 				{
-					if( m_Pattern[i] == 1 )
+					if( m_Pattern[i] == (int)ElementTypes.Bar )
 					{
 						FillRectangle(g, i * fOneSlit, j, fOneSlit, fBarHeight, nUnit, fxDpi, fyDpi);
 					}
 					// ガードバー（長いバー）
-					else if( m_Pattern[i] == 2 )
+					else if( m_Pattern[i] == (int)ElementTypes.LongBar )
 					{
 						FillRectangle(g, i * fOneSlit, j, fOneSlit, fLength, nUnit, fxDpi, fyDpi);
 					}
@@ -3408,8 +3398,7 @@ namespace WelvaLia
 					nMoveX = fOneSlit * 10;
 					nMoveX = nMoveX + (fOneSlit * 7 - nPosX) / 2.0F;
 
-					i = 1;
-					for(; i < 7; i++)
+					for(i = 1; i < 7; i++)
 					{
 						Message =  strNativeValue.Substring(i,1);
 						DrawString(g, nMoveX, nMoveY, Message, 1, nUnit, fxDpi, fyDpi, nFontSize);
@@ -3461,9 +3450,9 @@ namespace WelvaLia
 
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3473,16 +3462,16 @@ namespace WelvaLia
 				if(m_bBearer)
 				{
 					// Bar area width, wide elements included, between the two frame sides.
-					fWideBar	= (m_nPatternSize + m_nWideBarCount * 1.5F) * fOneSlit;
+					fInnerWidth	= (m_nPatternSize + m_nWideBarCount * 1.5F) * fOneSlit;
 
 					// 左縦線
 					FillRectangle(g, 0.0F, 0.0F, fQuiet, fBarHeight + fGap * 2, nUnit, fxDpi, fyDpi);
 					// 上横線
-					FillRectangle(g, 0.0F, 0.0F, fWideBar + fQuiet * 2, fGap, nUnit, fxDpi, fyDpi);
+					FillRectangle(g, 0.0F, 0.0F, fInnerWidth + fQuiet * 2, fGap, nUnit, fxDpi, fyDpi);
 					// 右縦線
-					FillRectangle(g, fWideBar + fQuiet, 0.0F, fQuiet, fBarHeight + fGap * 2, nUnit, fxDpi, fyDpi);
+					FillRectangle(g, fInnerWidth + fQuiet, 0.0F, fQuiet, fBarHeight + fGap * 2, nUnit, fxDpi, fyDpi);
 					// 下横線
-					FillRectangle(g, 0.0F, (fBarHeight + fGap), fWideBar + fQuiet * 2, fGap, nUnit, fxDpi, fyDpi);
+					FillRectangle(g, 0.0F, (fBarHeight + fGap), fInnerWidth + fQuiet * 2, fGap, nUnit, fxDpi, fyDpi);
 				}
 
 				// fOffset collects the extra width of every wide element so far, so later modules
@@ -3563,18 +3552,18 @@ namespace WelvaLia
 				if(nUnit == Units.Pixel && (int)fOneSlit == 0 )
 					fOneSlit = 1.0F;
 
-				// fHalfSlit is the actual width of each gap, pattern value 5: the character gap,
+				// fCharGap is the actual width of each gap, pattern value 5: the character gap,
 				// or one module.
-				fHalfSlit		= m_fCharGap == 0 ? fOneSlit : m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_fCharGap, fxDpi);
-				if(nUnit == Units.Pixel && (int)fHalfSlit == 0 )
-					fHalfSlit = 1.0F;
+				fCharGap		= m_fCharGap == 0 ? fOneSlit : m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_fCharGap, fxDpi);
+				if(nUnit == Units.Pixel && (int)fCharGap == 0 )
+					fCharGap = 1.0F;
 
 				// The automatic margin is the larger of 2.54 mm and ten modules.
 				fQuiet			= m_fQuiet == 0 ? System.Math.Max(m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 2.54F, fxDpi),fOneSlit * 10) : m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_fQuiet, fxDpi);
 
 				// A temporary total width in the drawing unit, used for the automatic bar height
 				// below.
-				fDtwSize = (m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1)) * fOneSlit + (fQuiet * 2) + (fHalfSlit * m_nGapCount);
+				fDtwSize = (m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1)) * fOneSlit + (fQuiet * 2) + (fCharGap * m_nGapCount);
 
 				// バーの高さ
 				if(m_fBarHeight != 0)
@@ -3587,9 +3576,9 @@ namespace WelvaLia
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3617,8 +3606,8 @@ namespace WelvaLia
 					}
 					else if(m_Pattern[i] == (int)ElementTypes.Gap ) 
 					{
-						// A gap's slot is resized from one module to fHalfSlit.
-						fOffset  =   fOffset + fHalfSlit - fOneSlit;
+						// A gap's slot is resized from one module to fCharGap.
+						fOffset  =   fOffset + fCharGap - fOneSlit;
 					}
 
 					i++;
@@ -3632,7 +3621,7 @@ namespace WelvaLia
 					nMessageCount	= m_strNativeValue.Length;
 					// The bar area is split evenly among the characters, and each character is
 					// centred in its share. NativeValue must not be empty.
-					fTmeasure = ( (m_nPatternSize - m_nGapCount + m_nWideBarCount * ( m_fBarRatio - 1 ) ) * fOneSlit + fHalfSlit *  m_nGapCount ) / nMessageCount;
+					fTmeasure = ( (m_nPatternSize - m_nGapCount + m_nWideBarCount * ( m_fBarRatio - 1 ) ) * fOneSlit + fCharGap *  m_nGapCount ) / nMessageCount;
 					// Characters start right after the left margin.
 					nMoveX = fQuiet + (fTmeasure - nPosX ) / 2.0F;
 
@@ -3665,13 +3654,13 @@ namespace WelvaLia
 				if(nUnit == Units.Pixel && (int)fOneSlit == 0 )
 					fOneSlit = 1.0F;
 
-				fHalfSlit		= m_fCharGap == 0 ? fOneSlit : m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_fCharGap, fxDpi);
-				if(nUnit == Units.Pixel && (int)fHalfSlit == 0 )
-					fHalfSlit = 1.0F;
+				fCharGap		= m_fCharGap == 0 ? fOneSlit : m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_fCharGap, fxDpi);
+				if(nUnit == Units.Pixel && (int)fCharGap == 0 )
+					fCharGap = 1.0F;
 
 				fQuiet			= m_fQuiet == 0 ? System.Math.Max(m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, 2.54F, fxDpi),fOneSlit * 10) : m_ConvertUnit.ConvertUnits(Units.Millimeter, nUnit, m_fQuiet, fxDpi);
 
-				fDtwSize = (m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1)) * fOneSlit + (fQuiet * 2) + (fHalfSlit * m_nGapCount);
+				fDtwSize = (m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1)) * fOneSlit + (fQuiet * 2) + (fCharGap * m_nGapCount);
 
 				// バーの高さ
 				if(m_fBarHeight != 0)
@@ -3683,9 +3672,9 @@ namespace WelvaLia
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3710,7 +3699,7 @@ namespace WelvaLia
 						fOffset  = fOffset + fOneSlit * m_fBarRatio - fOneSlit;
 						break;
 					case ElementTypes.Gap:
-						fOffset  =   fOffset + fHalfSlit - fOneSlit;
+						fOffset  =   fOffset + fCharGap - fOneSlit;
 						break;
 					}
                     i++;                    
@@ -3723,7 +3712,7 @@ namespace WelvaLia
 				{
 					nMessageCount	= m_strNativeValue.Length;
 					// The text is spread evenly over the bar area, as in CodaBar.
-					fTmeasure = ( (m_nPatternSize - m_nGapCount + m_nWideBarCount * ( m_fBarRatio - 1 ) ) * fOneSlit + fHalfSlit *  m_nGapCount ) / nMessageCount;
+					fTmeasure = ( (m_nPatternSize - m_nGapCount + m_nWideBarCount * ( m_fBarRatio - 1 ) ) * fOneSlit + fCharGap *  m_nGapCount ) / nMessageCount;
 					nMoveX = fQuiet + (fTmeasure - nPosX ) / 2.0F;
 					nMoveY = fBarHeight;
 					i = 0;
@@ -3780,7 +3769,7 @@ namespace WelvaLia
 				i			= 0;
 				while( i < m_nPatternSize )
 				{
-					if(m_Pattern[i] == 1 )
+					if(m_Pattern[i] == (int)ElementTypes.Bar )
 						nBarCount  ++;
 					i++;
 				}
@@ -3792,9 +3781,9 @@ namespace WelvaLia
 				fDtwSize	= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fBarHeight + nPosY, fyDpi);
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 // Set before any bar is drawn, because FillRectangle rotates about its centre.
@@ -3814,7 +3803,7 @@ namespace WelvaLia
 				// leaving a 2-pixel space.
 				while( i < m_nPatternSize )
 				{
-					if(m_Pattern[i] == 1)
+					if(m_Pattern[i] == (int)ElementTypes.Bar)
 					{
 						// fLength now means the accumulated shift, not a bar length.
 						fLength = fLength + (fOneSlit + nBlackRevision - (fOneSlit + nWhiteRevision)) * nSpaceCount;
@@ -3872,13 +3861,13 @@ namespace WelvaLia
 
 				// The full bar height is six modules.
 				fBarHeight		= fOneSlit * 6;
-				fBarSize		= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, (float)m_nPatternSize * fOneSlit, fxDpi);
-				fDtwSize		= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fOneSlit * (float)6, fyDpi);
+				fBarSize		= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_nPatternSize * fOneSlit, fxDpi);
+				fDtwSize		= m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, fOneSlit * 6, fyDpi);
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3923,9 +3912,9 @@ namespace WelvaLia
 				fDtwSize  = m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_PatternSize.Height  * fOneSlit + fQuiet * 2, fyDpi);
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3963,9 +3952,9 @@ namespace WelvaLia
 				fDtwSize  = m_ConvertUnit.ConvertUnits(nUnit, Units.Millimeter, m_PatternSize.Height * fBarHeight, fyDpi);
 				if(m_nRotate == Rotates.Rotate90 || m_nRotate == Rotates.Rotate270)
 				{
-					fElement		= fBarSize;
+					fSwap		= fBarSize;
 					fBarSize		= fDtwSize;
-					fDtwSize		= fElement;
+					fDtwSize		= fSwap;
                 }
 
                 m_BarCodeSize	= new SizeF(fBarSize, fDtwSize);
@@ -3994,24 +3983,23 @@ namespace WelvaLia
         /// <summary>
         /// バーの矩形を描画
         /// </summary>
-        private void FillRectangle(Graphics g, float sx, float sy, float ex, float ey, Units nUnit, float fxDpi, float fyDpi)
+        private void FillRectangle(Graphics g, float sx, float sy, float fWidth, float fHeight, Units nUnit, float fxDpi, float fyDpi)
 		{
 			// Shifts and widens the rectangle according to BlackRatio.
 			float	nMove;
 			float	nPar;
-			// Only millimetre drawing is adjusted. For example, with a ratio of 110 and a width ex
-			// of 10, sx drops by 0.005 and ex grows by 0.005.
+			// Only millimetre drawing is adjusted. For example, with a ratio of 110 and a width of
+			// 10, sx drops by 0.005 and the width grows by 0.005.
 			if(nUnit == Units.Millimeter && m_nBlackRatio != 100 )
 			{
-				nMove = ex * ( m_nBlackRatio - 100) / 10000;
+				nMove = fWidth * ( m_nBlackRatio - 100) / 10000;
 				nPar  = nMove / 2;
 				nMove = nPar - nMove;
-				sx	  = sx + (float)nMove;
-				ex	  = ex + (float)nPar;
+				sx	  = sx + nMove;
+				fWidth	  = fWidth + nPar;
 			}
 			
-			// ex and ey are used as width and height, not end coordinates.
-			RectangleF	rect = new RectangleF(sx, sy, ex, ey);
+			RectangleF	rect = new RectangleF(sx, sy, fWidth, fHeight);
 			// Rebuilt for every rectangle, because it carries both the rotation and the print
 			// offset.
 			System.Drawing.Drawing2D.Matrix		mtxRotate = new System.Drawing.Drawing2D.Matrix();
@@ -4326,8 +4314,8 @@ namespace WelvaLia
             }
 			// 幅
 			float	fchrBar			= m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, m_fElement, fxDpi);
-            float	fMsageWidth		= 0;
-            float	fMsageWidthTmp	= 0;
+            float	fMessageWidth		= 0;
+            float	fMessageWidthTmp	= 0;
             float	fPrintchr		= 0;
 
 			switch(m_nType) 
@@ -4339,23 +4327,23 @@ namespace WelvaLia
 			case Types.UPCE:
 				// Any non-zero text height is at least 0.352778 mm, one point.
 				if(charsize > 0  && charsize < 0.352778F )
-					charsize  = (float)0.352778;
+					charsize  = 0.352778F;
                 // The automatic height is 2.4 mm × zoom/100.
-                m_fCharHeight  = charsize > 0 ? charsize : 2.4F * (float)m_nZoom / 100.0F;
+                m_fCharHeight  = charsize > 0 ? charsize : 2.4F * m_nZoom / 100.0F;
 				// Rebuilds m_Font at the computed height, keeping only the name and style.
 				m_Font			= new Font(m_Font.Name, m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Point, m_fCharHeight, fyDpi), m_Font.Style );
-				fMsageWidth	= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
-				fMsageWidthTmp= m_ConvertUnit.ConvertFromFontSize(m_Font);
+				fMessageWidth	= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
+				fMessageWidthTmp= m_ConvertUnit.ConvertFromFontSize(m_Font);
 				// Height of the text cell in millimetres.
-				fPrintchr		= fMsageWidth * fMsageWidthTmp;
+				fPrintchr		= fMessageWidth * fMessageWidthTmp;
 				// The module is 0.33 mm at zoom 100.
 				fchrBar			= 0.33F * m_nZoom / 100.0F ;
 				// The automatic bar height is 22.86 mm × zoom/100.
-				fBarHeight		= m_fBarHeight != 0 ? m_fBarHeight : 22.86F * (float)m_nZoom / 100.0F;
+				fBarHeight		= m_fBarHeight != 0 ? m_fBarHeight : 22.86F * m_nZoom / 100.0F;
 				// Text adds its cell plus a 0.3 mm × zoom/100 gap. For example, at zoom 100 with a
 				// 95-element pattern the width is 31.35 mm.
 				if(m_bDrawMessage )
-					fBarHeight += fPrintchr + 0.3F * (float)m_nZoom / 100.0F;
+					fBarHeight += fPrintchr + 0.3F * m_nZoom / 100.0F;
 				// Width is the pattern length times the module.
 				fxDtwSize		= m_nPatternSize * fchrBar;
 				fyDtwSize		= fBarHeight;
@@ -4369,29 +4357,29 @@ namespace WelvaLia
                 i = 0;
                 while( i < m_nPatternSize )
                 {
-					if(m_Pattern[i] == 3 || m_Pattern[i] == 4 )
+					if(m_Pattern[i] == (int)ElementTypes.WideSpace || m_Pattern[i] == (int)ElementTypes.WideBar )
 						m_nWideBarCount ++;
 					i++;
 				}
 
 				// Any non-zero text height is at least 0.352778 mm, one point.
 				if(charsize > 0 && charsize <  0.352778F )
-					charsize  = (float)0.352778;
-                m_fCharHeight  	= charsize > 0 ? charsize : 5.72F * (float)m_nZoom / 100.0F;
+					charsize  = 0.352778F;
+                m_fCharHeight  	= charsize > 0 ? charsize : 5.72F * m_nZoom / 100.0F;
 				m_Font			= new Font(m_Font.Name, m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Point, m_fCharHeight, fyDpi), m_Font.Style );
-				fMsageWidth	= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
-				fMsageWidthTmp= m_ConvertUnit.ConvertFromFontSize(m_Font);
-				fPrintchr		= fMsageWidth * fMsageWidthTmp;
+				fMessageWidth	= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
+				fMessageWidthTmp= m_ConvertUnit.ConvertFromFontSize(m_Font);
+				fPrintchr		= fMessageWidth * fMessageWidthTmp;
 				// The module is 1.016 mm at zoom 100.
-				fchrBar			= (float)1.016F * (float)m_nZoom / (float)100.0 ;
-				fBarHeight		= m_fBarHeight != 0 ? m_fBarHeight : 31.8F * (float)m_nZoom / 100.0F;
+				fchrBar			= 1.016F * m_nZoom / 100.0F;
+				fBarHeight		= m_fBarHeight != 0 ? m_fBarHeight : 31.8F * m_nZoom / 100.0F;
 				if(m_bDrawMessage )
 					fBarHeight += fPrintchr;
 				float	fEdges;
 				// The bearer adds 4.8 mm × zoom/100 on each side, and only when Bearer is on.
-				fEdges		= m_bBearer ? 4.8F * (float)m_nZoom / 100.0F : 0.0F;
+				fEdges		= m_bBearer ? 4.8F * m_nZoom / 100.0F : 0.0F;
 				// Each wide element adds 1.5 modules, then the bearer on both sides.
-				fxDtwSize	= (m_nPatternSize + m_nWideBarCount * 1.5F) * (float)fchrBar + fEdges * 2;
+				fxDtwSize	= (m_nPatternSize + m_nWideBarCount * 1.5F) * fchrBar + fEdges * 2;
 				fyDtwSize	= fBarHeight + fEdges * 2;
 				break;
 
@@ -4401,9 +4389,9 @@ namespace WelvaLia
 				i = 0;
 				while( i < m_nPatternSize )
 				{
-					if(m_Pattern[i] == 3 || m_Pattern[i] == 4 )
+					if(m_Pattern[i] == (int)ElementTypes.WideSpace || m_Pattern[i] == (int)ElementTypes.WideBar )
 						m_nWideBarCount ++;
-					if( m_Pattern[i] == 5 )
+					if( m_Pattern[i] == (int)ElementTypes.Gap )
 						m_nGapCount	 ++;
 					i++;
 				}
@@ -4416,15 +4404,15 @@ namespace WelvaLia
 				// A zero character gap means one module.
 				fCharGap        = m_fCharGap == 0 ? fchrBar : m_fCharGap;
 				// The automatic margin is the larger of 2.54 mm and ten modules.
-				fQuiet			= m_fQuiet == 0 ? System.Math.Max((float)2.54, (float)fchrBar * 10.0F) : m_fQuiet;				
+				fQuiet			= m_fQuiet == 0 ? System.Math.Max(2.54F, fchrBar * 10.0F) : m_fQuiet;				
 				if(charsize > 0  && charsize < 0.352778F )
-					charsize  = (float)0.352778;
+					charsize  = 0.352778F;
                 // The automatic text height is eight modules.
                 m_fCharHeight  = charsize > 0 ? charsize : fchrBar * 8.0F;
 				m_Font = new Font(m_Font.Name, m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Point, m_fCharHeight, fyDpi), m_Font.Style );
-				fMsageWidth		= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
-				fMsageWidthTmp	= m_ConvertUnit.ConvertFromFontSize(m_Font);
-				fPrintchr		= fMsageWidth * fMsageWidthTmp;
+				fMessageWidth		= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
+				fMessageWidthTmp	= m_ConvertUnit.ConvertFromFontSize(m_Font);
+				fPrintchr		= fMessageWidth * fMessageWidthTmp;
 				// For example, 100 elements with 10 wide ones, 4 gaps, a ratio of 2.5 and a 0.5 mm
 				// module give (96 + 15) × 0.5 + 2 × 5 + 4 × 0.5 = 67.5 mm.
 				fWidth			= (m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1)) * fchrBar + fQuiet * 2.0F + fCharGap * m_nGapCount;
@@ -4444,9 +4432,9 @@ namespace WelvaLia
 				i = 0;
 				while( i < m_nPatternSize )
 				{
-					if(m_Pattern[i] == 3 || m_Pattern[i] == 4 )
+					if(m_Pattern[i] == (int)ElementTypes.WideSpace || m_Pattern[i] == (int)ElementTypes.WideBar )
 						m_nWideBarCount ++;
-					if( m_Pattern[i] == 5 )
+					if( m_Pattern[i] == (int)ElementTypes.Gap )
 						m_nGapCount	 ++;
 					i++;
 				}
@@ -4457,14 +4445,14 @@ namespace WelvaLia
 					fchrBar = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, fchrBar, fxDpi);
 
 				fCharGap        = m_fCharGap == 0 ? fchrBar : m_fCharGap;
-				fQuiet			= m_fQuiet == 0 ? System.Math.Max((float)2.54, (float)fchrBar * 10.0F) : m_fQuiet;				
+				fQuiet			= m_fQuiet == 0 ? System.Math.Max(2.54F, fchrBar * 10.0F) : m_fQuiet;				
 				if(charsize > 0  && charsize < 0.352778F )
-					charsize  = (float)0.352778;
+					charsize  = 0.352778F;
                 m_fCharHeight  = charsize > 0 ? charsize : fchrBar * 8.0F;
 				m_Font = new Font(m_Font.Name, m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Point, m_fCharHeight, fyDpi), m_Font.Style );
-				fMsageWidth		= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
-				fMsageWidthTmp	= m_ConvertUnit.ConvertFromFontSize(m_Font);
-				fPrintchr		= fMsageWidth * fMsageWidthTmp;
+				fMessageWidth		= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
+				fMessageWidthTmp	= m_ConvertUnit.ConvertFromFontSize(m_Font);
+				fPrintchr		= fMessageWidth * fMessageWidthTmp;
 				fWidth			= (m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1)) * fchrBar + fQuiet * 2.0F + fCharGap * m_nGapCount;
 				// The automatic height is the larger of 6.35 mm and 15% of the width.
 				fBarHeight		= m_fBarHeight != 0 ? m_fBarHeight : System.Math.Max(6.35F, fWidth * 0.15F);
@@ -4489,12 +4477,12 @@ namespace WelvaLia
 				fBarHeight		= m_fBarHeight != 0 ? m_fBarHeight : System.Math.Max(5.0F, m_nPatternSize * fchrBar * 0.15F);
 
 				if(charsize > 0 && charsize < 0.352778F )
-					charsize  = (float)0.352778;
+					charsize  = 0.352778F;
                 m_fCharHeight  	= charsize > 0 ? charsize : fchrBar * 8.0F;
 				m_Font			= new Font(m_Font.Name, m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Point, m_fCharHeight, fyDpi), m_Font.Style );
-				fMsageWidth		= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
-				fMsageWidthTmp	= m_ConvertUnit.ConvertFromFontSize(m_Font);
-				fPrintchr		= fMsageWidth * fMsageWidthTmp;
+				fMessageWidth		= m_ConvertUnit.ConvertUnits(Units.Point, Units.Millimeter, m_Font.Size, fyDpi);
+				fMessageWidthTmp	= m_ConvertUnit.ConvertFromFontSize(m_Font);
+				fPrintchr		= fMessageWidth * fMessageWidthTmp;
 				if(m_bDrawMessage )
 					fBarHeight	 += fPrintchr;
 
@@ -4524,15 +4512,15 @@ namespace WelvaLia
                 i               = 0;
 				while( i < m_nPatternSize )
 				{
-					if(m_Pattern[i] == 1)
+					if(m_Pattern[i] == (int)ElementTypes.Bar)
 						nBarCount  = nBarCount + 1;
                 	i++;
                 }
 
 				// Bars at the module plus the black correction, plus both margins.
-				fxDtwSize		= (float)nBarCount * ( fchrBar + fBlackRevi) + (float)fQuiet * 2;
+				fxDtwSize		= nBarCount * ( fchrBar + fBlackRevi) + fQuiet * 2;
 				// Spaces at the module plus the white correction.
-				fxDtwSize		= fxDtwSize + (float)(m_nPatternSize - nBarCount) * (fchrBar + fWhiteRevi);
+				fxDtwSize		= fxDtwSize + (m_nPatternSize - nBarCount) * (fchrBar + fWhiteRevi);
 				fyDtwSize		= fBarHeight;
 				break;
 			// CustomBarCode: the module is the point size divided by 6, converted to millimetres.
@@ -4574,7 +4562,7 @@ namespace WelvaLia
 
 				fxDtwSize		= m_PatternSize.Width * fchrBar + fQuiet * 2;
 				// Rows times the row height.
-				fyDtwSize		= (float)m_PatternSize.Height * fBarHeight;
+				fyDtwSize		= m_PatternSize.Height * fBarHeight;
 				break;
 			}
 			
@@ -4604,7 +4592,7 @@ namespace WelvaLia
 			float	fChangeWidth	= 0;
 			int		nZoom			= 100;
 			float	fBarWidth		= m_fBarWidth;
-			float	fGapSize		= 0;
+			float	fModuleCount		= 0;
 			float	fElement		= 0;
 			float	fxDpi			= 0;
 			// The resolution along the bars, used for the one-pixel minimum.
@@ -4619,7 +4607,7 @@ namespace WelvaLia
 			{
 			case Types.JAN13:
 				// A JAN13 code is 37.29 mm wide at zoom 100.
-				fChangeWidth	= (float)    (37.290001);
+				fChangeWidth	= 37.290001F;
 				// For example, a 50 mm target gives (int)(5000 / 37.29) = 134.
 				nZoom			= (int)(m_fBarWidth * 100 / fChangeWidth);
 				// Clamped to 50–200 before CalcZoom, which then snaps to pixels in Pixel units.
@@ -4630,7 +4618,7 @@ namespace WelvaLia
 				CalcZoom(nZoom, true);
 				break;
 			case Types.JAN8:
-				fChangeWidth	= (float)    (26.730001);
+				fChangeWidth	= 26.730001F;
 				nZoom			= (int)(m_fBarWidth * 100 / fChangeWidth);
 				if(nZoom < 50 )
 					nZoom = 50;
@@ -4639,7 +4627,7 @@ namespace WelvaLia
 				CalcZoom(nZoom, true);
 				break;
 			case Types.UPCA:
-				fChangeWidth	= (float)    (35.970001);
+				fChangeWidth	= 35.970001F;
 				nZoom			= (int)(m_fBarWidth * 100 / fChangeWidth);
 				if(nZoom < 50 )
 					nZoom = 50;
@@ -4648,7 +4636,7 @@ namespace WelvaLia
 				CalcZoom(nZoom, true);
 				break;
 			case Types.UPCE:
-				fChangeWidth	= (float)    (21.45);
+				fChangeWidth	= 21.45F;
 				nZoom			= (int)(m_fBarWidth * 100 / fChangeWidth);
 				if(nZoom < 50 )
 					nZoom = 50;
@@ -4658,7 +4646,7 @@ namespace WelvaLia
 				break;
 			// ITF variants use a 25–120 range. The bearer frame is not part of the width at 100%.
 			case Types.ITF6:
-				fChangeWidth	= (float)     77.724;
+				fChangeWidth	= 77.724F;
 				nZoom			= (int)(m_fBarWidth * 100 / fChangeWidth);
 				if(nZoom < 25 )
 					nZoom = 25;
@@ -4667,7 +4655,7 @@ namespace WelvaLia
 				CalcZoom(nZoom, true);
 				break;
 			case Types.ITF14:
-				fChangeWidth	= (float)     122.428;
+				fChangeWidth	= 122.428F;
 				nZoom			= (int)(m_fBarWidth * 100 / fChangeWidth);
 				if(nZoom < 25 )
 					nZoom = 25;
@@ -4676,7 +4664,7 @@ namespace WelvaLia
 				CalcZoom(nZoom, true);
 				break;
 			case Types.ITF16:
-				fChangeWidth	= (float)     128.524;
+				fChangeWidth	= 128.524F;
 				nZoom			= (int)(m_fBarWidth * 100 / fChangeWidth);
 				if(nZoom < 25 )
 					nZoom = 25;
@@ -4712,11 +4700,11 @@ namespace WelvaLia
 			case Types.CodaBar:
 				// Module count: narrow modules plus ratio − 1 extra for each wide element. Gaps
 				// are removed from the count.
-				fGapSize = m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1);
+				fModuleCount = m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1);
 				// With automatic gaps, each of the Length − 1 gaps between characters adds one
 				// module.
 				if(m_fCharGap == 0)
-					fGapSize += m_strNativeValue.Length - 1;
+					fModuleCount += m_strNativeValue.Length - 1;
 				else
 					fBarWidth -= m_fCharGap * (m_strNativeValue.Length - 1);
 
@@ -4725,20 +4713,20 @@ namespace WelvaLia
 				if(m_fQuiet == 0)
 				{
 					// A trial element with 5.08 mm (2 × 2.54) taken off for the fixed margins.
-					fElement = (fBarWidth - (float)5.08) / (float)fGapSize;
+					fElement = (fBarWidth - 5.08F) / fModuleCount;
 					// Under 0.254 mm the fixed 2.54 mm margins win, so their 5.08 mm comes off the
 					// target width.
-					if(fElement < (float)0.254)
+					if(fElement < 0.254F)
 					{
-						fBarWidth -= (float)5.08;
+						fBarWidth -= 5.08F;
 					}
 
 					// Otherwise ten modules per side win, so 20 modules are added instead. For
 					// example, a 60 mm target over 120 modules gives 54.92 / 120 ≈ 0.458 mm, then
 					// 60 / 140 ≈ 0.429 mm.
-					if(fElement >= (float)0.254)
+					if(fElement >= 0.254F)
 					{
-						fGapSize += (float)20;
+						fModuleCount += 20;
 					}
 				}
 				else
@@ -4748,11 +4736,11 @@ namespace WelvaLia
 				}
 
 				// The final element is what is left of the width divided by the module count.
-				fElement = fBarWidth / fGapSize;
+				fElement = fBarWidth / fModuleCount;
 				// A zero or negative result falls back to 0.191 mm.
 				if(fElement <= 0)
 				{
-					fElement = (float)0.191;
+					fElement = 0.191F;
 				}
 				else
 				{
@@ -4768,9 +4756,9 @@ namespace WelvaLia
 					else
 					{
 						// Non-pixel units check the one-pixel minimum at a fixed 96 dpi.
-						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fElement, (float)96) < 1)
+						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fElement, 96) < 1)
 						{
-							fElement = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, (float)96);
+							fElement = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, 96);
 						}
 					}
 				}
@@ -4780,23 +4768,23 @@ namespace WelvaLia
 				break;
 			// Code39 uses the same solution as CodaBar.
 			case Types.Code39:
-				fGapSize = m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1);
+				fModuleCount = m_nPatternSize - m_nGapCount + m_nWideBarCount * (m_fBarRatio - 1);
 				if(m_fCharGap == 0)
-					fGapSize += m_strNativeValue.Length - 1;
+					fModuleCount += m_strNativeValue.Length - 1;
 				else
 					fBarWidth -= m_fCharGap * (m_strNativeValue.Length - 1);
 
 				if(m_fQuiet == 0)
 				{
-					fElement = (fBarWidth - (float)5.08) / (float)fGapSize;
-					if(fElement < (float)0.254)
+					fElement = (fBarWidth - 5.08F) / fModuleCount;
+					if(fElement < 0.254F)
 					{
-						fBarWidth -= (float)5.08;
+						fBarWidth -= 5.08F;
 					}
 
-					if(fElement >= (float)0.254)
+					if(fElement >= 0.254F)
 					{
-						fGapSize += (float)20;
+						fModuleCount += 20;
 					}
 				}
 				else
@@ -4804,10 +4792,10 @@ namespace WelvaLia
 					fBarWidth -= m_fQuiet * 2;
 				}
 
-				fElement = fBarWidth / fGapSize;
+				fElement = fBarWidth / fModuleCount;
 				if(fElement <= 0)
 				{
-					fElement = (float)0.191;
+					fElement = 0.191F;
 				}
 				else
 				{
@@ -4820,9 +4808,9 @@ namespace WelvaLia
 					}
 					else
 					{
-						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fElement, (float)96) < 1)
+						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fElement, 96) < 1)
 						{
-							fElement = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, (float)96);
+							fElement = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, 96);
 						}
 					}
 				}
@@ -4834,18 +4822,18 @@ namespace WelvaLia
 			case Types.Code128:
 			case Types.EAN128:
 				// Pattern modules are the units of width.
-				fGapSize = m_nPatternSize;
+				fModuleCount = m_nPatternSize;
 				if(m_fQuiet == 0)
 				{
-					fElement = (fBarWidth - (float)5.08) / (float)fGapSize;
-					if(fElement < (float)0.254)
+					fElement = (fBarWidth - 5.08F) / fModuleCount;
+					if(fElement < 0.254F)
 					{
-						fBarWidth -= (float)5.08;
+						fBarWidth -= 5.08F;
 					}
 
-					if(fElement >= (float)0.254)
+					if(fElement >= 0.254F)
 					{
-						fGapSize += (float)20;
+						fModuleCount += 20;
 					}
 				}
 				else
@@ -4853,10 +4841,10 @@ namespace WelvaLia
 					fBarWidth -= m_fQuiet * 2;
 				}
 
-				fElement = fBarWidth / fGapSize;
+				fElement = fBarWidth / fModuleCount;
 				if(fElement <= 0)
 				{
-					fElement = (float)0.191;
+					fElement = 0.191F;
 				}
 				else
 				{
@@ -4869,9 +4857,9 @@ namespace WelvaLia
 					}
 					else
 					{
-						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fElement, (float)96) < 1)
+						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fElement, 96) < 1)
 						{
-							fElement = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, (float)96);
+							fElement = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, 96);
 						}
 					}
 				}
@@ -4892,7 +4880,7 @@ namespace WelvaLia
 				// Same fallback and one-pixel minimum as the linear types.
 				if(fBarWidth <= 0)
 				{
-					fBarWidth = (float) 0.191;
+					fBarWidth = 0.191F;
 				}
 				else
 				{
@@ -4905,9 +4893,9 @@ namespace WelvaLia
 					}
 					else
 					{
-						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fBarWidth, (float)96) < 1)
+						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fBarWidth, 96) < 1)
 						{
-							fBarWidth = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, (float)96);
+							fBarWidth = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, 96);
 						}
 					}
 				}
@@ -4921,12 +4909,12 @@ namespace WelvaLia
 				if(m_fQuiet != 0)
 					fBarWidth = (fBarWidth - m_fQuiet * 2)/ m_PatternSize.Width;
 				else
-					fBarWidth = (fBarWidth - (float)5.08) / m_PatternSize.Width;
+					fBarWidth = (fBarWidth - 5.08F) / m_PatternSize.Width;
 
 
 				if(fBarWidth <= 0)
 				{
-					fBarWidth = (float) 0.191;
+					fBarWidth = 0.191F;
 				}
 				else
 				{
@@ -4939,9 +4927,9 @@ namespace WelvaLia
 					}
 					else
 					{
-						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fBarWidth, (float)96) < 1)
+						if(m_ConvertUnit.ConvertUnits(Units.Millimeter, Units.Pixel, fBarWidth, 96) < 1)
 						{
-							fBarWidth = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, (float)96);
+							fBarWidth = m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Millimeter, 1, 96);
 						}
 					}
 				}
@@ -4959,7 +4947,7 @@ namespace WelvaLia
 		{
 			// Sets the zoom for the fixed-module types and clamps it to their range. In Pixel
 			// units it also adjusts the zoom so that one module is a whole number of pixels.
-			float	nBarWidth = (float)0.33;		// 倍率100%のときのバーの幅
+			float	fBarWidth = 0.33F;		// 倍率100%のときのバーの幅
 			// The raw value is stored first, so it is kept even when the type returns early below.
 			m_nZoom	= nZoom;
 			// Clears any earlier error. The caller raises a range error through SetError.
@@ -4973,7 +4961,7 @@ namespace WelvaLia
 			case Types.JAN8:
 			case Types.UPCA:
 			case Types.UPCE:
-				nBarWidth = 0.33F;
+				fBarWidth = 0.33F;
 				// Out-of-range values flag errZoom, or errPoint when called with bZoom false, and
 				// are then clamped.
 				if(m_nZoom < 50 || m_nZoom > 200 )
@@ -4981,7 +4969,7 @@ namespace WelvaLia
 					m_nErrorNumber = bZoom ? ErrorNumbers.errZoom : ErrorNumbers.errPoint;
 					if(m_nZoom < 50)
 						m_nZoom = 50;
-					if(m_nZoom > 120)
+					if(m_nZoom > 200)
 						m_nZoom = 200;
 				}
 				break;
@@ -4990,7 +4978,7 @@ namespace WelvaLia
 			case Types.ITF14:
 			case Types.ITF16:
 			case Types.ITF:
-				nBarWidth = 1.016F;
+				fBarWidth = 1.016F;
 				if(m_nZoom < 25 || m_nZoom > 120 )
 				{
 					m_nErrorNumber = bZoom ? ErrorNumbers.errZoom : ErrorNumbers.errPoint;
@@ -5003,14 +4991,13 @@ namespace WelvaLia
 			// CustomBarCode treats the zoom as tenths of a point, with an 80–200 range.
 			case Types.CustomBarCode:
 				// For example, zoom 100 is 10 points.
-				float dpoint = ( (float)m_nZoom / 10.0F);
-				nBarWidth = dpoint * 25.4F / 72;
+				fBarWidth = m_nZoom / 10.0F * 25.4F / 72;
 				if(m_nZoom < 80 || m_nZoom > 200 )
 				{
 					m_nErrorNumber = bZoom ? ErrorNumbers.errZoom : ErrorNumbers.errPoint;
 					if(m_nZoom < 80)
 						m_nZoom = 80;
-					if(m_nZoom > 120)
+					if(m_nZoom > 200)
 						m_nZoom = 200;
 				}
 				break;
@@ -5032,23 +5019,23 @@ namespace WelvaLia
 				if(m_nType == Types.CustomBarCode)
 				{
 					// The point size converted to whole pixels, truncated.
-					int	fDec	= (int)m_ConvertUnit.ConvertUnits(Units.Point, Units.Pixel, m_nZoom / 10.0F, fxDpi);
+					int	nDots	= (int)m_ConvertUnit.ConvertUnits(Units.Point, Units.Pixel, m_nZoom / 10.0F, fxDpi);
 					// Rounded up to the next multiple of 6. For example, 13 pixels becomes 18.
-					if(fDec % 6 != 0)
-						fDec += 6 - fDec % 6;
-					float	fSrc	= m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Point, fDec, fxDpi);
+					if(nDots % 6 != 0)
+						nDots += 6 - nDots % 6;
+					float	fSrc	= m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Point, nDots, fxDpi);
 					// If rounding up would exceed 20 points, it is rounded down to a multiple of 6
 					// instead.
 					if(fSrc > 20)
 					{
-						fDec	= (int)m_ConvertUnit.ConvertUnits(Units.Point, Units.Pixel, m_nZoom / 10.0F, fxDpi);
-						if(fDec % 6 != 0 )
-							fDec -= fDec % 6;
-						fSrc	= m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Point, fDec, fxDpi);
+						nDots	= (int)m_ConvertUnit.ConvertUnits(Units.Point, Units.Pixel, m_nZoom / 10.0F, fxDpi);
+						if(nDots % 6 != 0 )
+							nDots -= nDots % 6;
+						fSrc	= m_ConvertUnit.ConvertUnits(Units.Pixel, Units.Point, nDots, fxDpi);
 					}
 					// m_dblPoint keeps the exact snapped point size for GetBarCodeSize2. The zoom
 					// keeps it only to one decimal place.
-					m_dblPoint	= (double)fSrc;
+					m_dblPoint	= fSrc;
 					m_nZoom		= (int)(fSrc * 10);
 				}
 				else
@@ -5056,7 +5043,7 @@ namespace WelvaLia
 					// pixel単位の場合は必ずピクセル値になるような倍率が計算される。
 					float	fBarZoom;
 					// Module width in millimetres at the requested zoom.
-					fBarZoom		= nBarWidth * m_nZoom / 100;
+					fBarZoom		= fBarWidth * m_nZoom / 100;
 					// Whole pixels that fit in that width, truncated.
 					int nDotDown = (int)(fBarZoom / (25.4F / fxDpi));
 					// Never less than one pixel.
@@ -5067,7 +5054,7 @@ namespace WelvaLia
 					// Back to a zoom. The + 0.9 keeps truncation from dropping below the snapped
 					// width. For example, at 96 dpi a 0.33 mm JAN module at zoom 100 is 1 pixel,
 					// so the zoom becomes (int)(80.18 + 0.9) = 81.
-					m_nZoom			= (int)(100 * fBarZoom / nBarWidth + 0.9F);
+					m_nZoom			= (int)(100 * fBarZoom / fBarWidth + 0.9F);
 				}
 			}
 

@@ -1470,11 +1470,10 @@ namespace WelvaLia
 		{
 			// Only a non-zero code is reported. If BarCodeClass still holds a code after a later
 			// setter that calls this method, the event is raised again.
-			ErrorNumbers nEN = m_BarCodeClass.ErrorNumber;
-			if (nEN != ErrorNumbers.errNoError)
+			ErrorNumbers nErrorNumber = m_BarCodeClass.ErrorNumber;
+			if (nErrorNumber != ErrorNumbers.errNoError)
 			{
-				BarCodeEventArgs bea = new BarCodeEventArgs(nEN);
-				OnError(bea);
+				OnError(new BarCodeEventArgs(nErrorNumber));
 			}
 		}
 
